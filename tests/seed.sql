@@ -1,0 +1,12 @@
+DELETE FROM Code;
+INSERT INTO Code VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
+DELETE FROM Department;
+INSERT INTO Department VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
+DELETE FROM CustomerClass;
+INSERT INTO CustomerClass VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
+DELETE FROM VendorClass;
+INSERT INTO VendorClass VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
+DELETE FROM InventoryClass;
+INSERT INTO InventoryClass VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
+DELETE FROM SettleStyle;
+INSERT INTO SettleStyle VALUES ('1', '一', 0), ('101', '一一', 1), ('2', '二', 0), ('3', '三', 1), ('301', '三一', 1);
