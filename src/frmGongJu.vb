@@ -14,6 +14,8 @@ Partial Public Class frmGongJu
         Dim TableName As String
     End Structure
     Dim CN As New SqlConnection
+    ' Index in BasicCode of the kind whose rows lvCode lists, set by JianCe.
+    Dim iBasic As Integer
 #End Region
 
     Public Sub New()
@@ -72,6 +74,7 @@ Partial Public Class frmGongJu
         CN = clsCN.ConnSQL()
 
         Dim i As Integer = cmbBasic.SelectedIndex
+        iBasic = i
 
         Dim lvItem As ListViewItem
 
@@ -164,7 +167,7 @@ Partial Public Class frmGongJu
             cEnd = item.SubItems(2).Text
             ' Writes the opposite of the shown flag, so every listed row must be a contradicting
             ' one.
-            strsql = "UPDATE " & BasicCode(cmbBasic.SelectedIndex).TableName & " SET " & BasicCode(cmbBasic.SelectedIndex).cEnd & " = " & IIf(cEnd = "末级", 0, 1) & " WHERE " & BasicCode(cmbBasic.SelectedIndex).cCode & " = '" & cCode.Replace("'", "''") & "'"
+            strsql = "UPDATE " & BasicCode(iBasic).TableName & " SET " & BasicCode(iBasic).cEnd & " = " & IIf(cEnd = "末级", 0, 1) & " WHERE " & BasicCode(iBasic).cCode & " = '" & cCode.Replace("'", "''") & "'"
             clsCN.ExecSQL(strsql)
         Next
 

@@ -51,8 +51,19 @@ Public Class DatabaseTests
                                       frm.btSHuaXin.PerformClick()
                                       frm.btQueDing.PerformClick()
                                       Assert.Equal(0, frm.lvCode.Items.Count)
+                                      ' A kind chosen after 检测 leaves the listed rows to the kind they came from.
+                                      frm.cmbBasic.SelectedIndex = 1
+                                      frm.btSHuaXin.PerformClick()
+                                      frm.cmbBasic.SelectedIndex = 2
+                                      frm.btQueDing.PerformClick()
                                   End Sub)
-        Dim dt As DataTable = clsCN.GetDS("SELECT cCode, bEnd FROM Code ORDER BY cCode", "code").Tables("code")
-        Assert.Equal("1:0 101:1 2:1 3:0 301:1", String.Join(" ", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1))))
+        Assert.Equal("1:0 101:1 2:1 3:0 301:1", Flags("SELECT cCode, bEnd FROM Code ORDER BY cCode"))
+        Assert.Equal("1:0 101:1 2:1 3:0 301:1", Flags("SELECT cDepCode, bDepEnd FROM Department ORDER BY cDepCode"))
+        Assert.Equal("1:0 101:1 2:0 3:1 301:1", Flags("SELECT cCCCode, bCCEnd FROM CustomerClass ORDER BY cCCCode"))
     End Sub
+
+    Shared Function Flags(ByVal strsql As String) As String
+        Dim dt As DataTable = clsCN.GetDS(strsql, "code").Tables("code")
+        Return String.Join(" ", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1)))
+    End Function
 End Class
