@@ -27,7 +27,7 @@ Partial Public Class frmGongJu
     End Sub
 
 #Region "Form events"
-    Private Sub frmBrow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGongJu_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Show()
         lvCode.View = View.Details
         lvCode.Columns.Add("名称", 120, HorizontalAlignment.Left)
