@@ -68,8 +68,8 @@ Partial Public Class frmGongJu
 
         Dim dr As SqlDataReader
         Dim drBasic As DataRow
-        Dim dsCode As New DataSet
-        Dim dtCode As New DataTable
+        Dim dsCode As DataSet
+        Dim dtCode As DataTable
 
         CN = clsCN.ConnSQL()
 
